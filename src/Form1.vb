@@ -16,6 +16,13 @@ Public Class Form1
 
     End Sub
 
+    Private Sub picSketch_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+        ' A press starts a stroke at the pressed point; MouseMove draws from there.
+        _bDown = True
+        _pixDown.X = e.X
+        _pixDown.Y = e.Y
+    End Sub
+
     Private Sub picSketch_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles picSketch.MouseMove
         If (_bDown = False) Then
             Return
