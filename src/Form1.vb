@@ -33,6 +33,7 @@ Public Class Form1
         Dim p As New Pen(Color.Orange, 3)
         g.DrawLine(p, _pixDown.X, _pixDown.Y, e.X, e.Y)
         g.Dispose()
+        p.Dispose()
 
         g = picSketch.CreateGraphics()
         g.DrawImage(_bmp, 0, 0)
@@ -68,9 +69,10 @@ Public Class Form1
 
     Private Sub LoadImage(ByRef bmp As Bitmap, ByVal sFile As String)
         If (pelritoUtils.isPC()) Then
-            Dim sr As New IO.StreamReader(sFile)
-            bmp = New Bitmap(sr.BaseStream)
-            sr.Close()
+            ' A bitmap needs its stream for as long as it lives, so copy it before the file closes.
+            Using sr As New IO.StreamReader(sFile), bmpFile As New Bitmap(sr.BaseStream)
+                bmp = New Bitmap(bmpFile)
+            End Using
         Else
             bmp = New Bitmap(sFile)
         End If
@@ -94,6 +96,7 @@ Public Class Form1
     End Sub
     Private Sub CreateNewBitmapBuffer()
         If (_bmp IsNot Nothing) Then
+            _bmp.Dispose()
             _bmp = Nothing
         End If
         ' Rebuilding discards all strokes; resize and Clear rely on this, and append mode redraws
