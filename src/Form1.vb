@@ -125,12 +125,12 @@ Public Class Form1
         Else
             ' On PC, we want to position the sketchpad in the center, with a margin around it,
             ' so it covers less of the screen
-            Dim f As Integer = Screen.PrimaryScreen.WorkingArea.Height / 10
-            ' Example: working height 1000 gives f = 100, so a 50 pixel margin on every side.
-            Me.Left = f / 2
-            Me.Top = f / 2
-            Me.Width = Screen.PrimaryScreen.WorkingArea.Width - f
-            Me.Height = Screen.PrimaryScreen.WorkingArea.Height - f
+            Dim iMargins As Integer = Screen.PrimaryScreen.WorkingArea.Height / 10
+            ' Example: working height 1000 gives iMargins = 100: 50 pixels on every side.
+            Me.Left = iMargins / 2
+            Me.Top = iMargins / 2
+            Me.Width = Screen.PrimaryScreen.WorkingArea.Width - iMargins
+            Me.Height = Screen.PrimaryScreen.WorkingArea.Height - iMargins
         End If
         ' Size the window first so the buffer matches the final canvas.
         CreateNewBitmapBuffer()
