@@ -143,8 +143,7 @@ Public Class Form1
         If (picSketch.Enabled = False) Then
             Return
         End If
-        Dim myGraphics As Graphics = e.Graphics
-        myGraphics.DrawImage(_bmp, New Rectangle(0, 0, _bmp.Width, _bmp.Height), New Rectangle(0, 0, _bmp.Width, _bmp.Height), _
+        e.Graphics.DrawImage(_bmp, New Rectangle(0, 0, _bmp.Width, _bmp.Height), New Rectangle(0, 0, _bmp.Width, _bmp.Height), _
         GraphicsUnit.Pixel)
     End Sub
 
